@@ -1,0 +1,55 @@
+Imports System.Reflection
+
+''' <summary>
+''' Answers the modal boxes that the code under test opens. A WinForms timer on the test's thread
+''' ticks inside the box's own message loop: a message box is closed and its text kept, any other
+''' modal dialog is handed to the answer (without one it is cancelled).
+''' </summary>
+Friend NotInheritable Class Dialogs
+    Implements IDisposable
+
+    Private ReadOnly Timer As New Timer With {.Interval = 50}
+    Private ReadOnly Answer As Action(Of Form)
+    Friend ReadOnly Texts As New List(Of String)
+
+    Friend Sub New(Optional answer As Action(Of Form) = Nothing)
+        Me.Answer = answer
+        AddHandler Timer.Tick, AddressOf Tick
+        Timer.Start()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each Box As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not Box.Modal Then Continue For
+            Dim Text = Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+            If Text IsNot Nothing Then
+                Texts.Add(Text.GetValue(Box))
+                Box.Close()
+            ElseIf Answer IsNot Nothing Then
+                Answer(Box)
+            Else
+                Box.DialogResult = DialogResult.Cancel
+            End If
+        Next
+    End Sub
+
+    Friend Sub Dispose() Implements IDisposable.Dispose
+        Timer.Dispose()
+    End Sub
+
+End Class
+
+Friend Module Ui
+
+    ''' <summary>A new Form1 as the program's default instance, the one that SVG_Export reads.</summary>
+    Friend Function NewForm1() As Global.mpr2svg.Form1
+        Global.mpr2svg.My.MyProject.Forms.Form1 = Nothing
+        Return Global.mpr2svg.My.MyProject.Forms.Form1
+    End Function
+
+    ''' <summary>Raises a control's Click event as a mouse click does.</summary>
+    Friend Sub Click(Control As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Control, {EventArgs.Empty})
+    End Sub
+
+End Module

@@ -57,7 +57,7 @@ Fehler:
 
             For Each foundFile As String In My.Computer.FileSystem.GetFiles(Dateiordner, FileIO.SearchOption.SearchTopLevelOnly, "*.mpr")
                 Dim Inhalt As String = File.ReadAllText(foundFile, Encoding.Default)
-                Dim Pfad() As String = Split(foundFile, "\", , CompareMethod.Binary)
+                Dim Pfad() As String = Split(foundFile, Path.DirectorySeparatorChar, , CompareMethod.Binary)
                 Dim Datei As String = Pfad(UBound(Pfad))
                 Dim Stamm As String = Replace(foundFile, Datei, "")
                 LiBoChe_DateiListe.Items.Add(Datei)

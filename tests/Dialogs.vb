@@ -44,8 +44,29 @@ Friend Module Ui
     ''' <summary>A new Form1 as the program's default instance, the one that SVG_Export reads.</summary>
     Friend Function NewForm1() As Global.mpr2svg.Form1
         Global.mpr2svg.My.MyProject.Forms.Form1 = Nothing
+        Global.mpr2svg.My.MyProject.Forms.Form1.Show()
         Return Global.mpr2svg.My.MyProject.Forms.Form1
     End Function
+
+    ''' <summary>A new empty folder, with the files given as name and text pairs.</summary>
+    Friend Function NewFolder(ParamArray NamesAndTexts As String()) As String
+        Dim Folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        For i = 0 To NamesAndTexts.Length - 1 Step 2
+            File.WriteAllText(Path.Combine(Folder, NamesAndTexts(i)), NamesAndTexts(i + 1))
+        Next
+        Return Folder
+    End Function
+
+    ''' <summary>Clicks a button whose folder dialog is answered with OK for the folder given.</summary>
+    Friend Sub ChooseFolder(Form As Global.mpr2svg.Form1, Button As Button, Folder As String)
+        Using New Dialogs(Sub(Box)
+                              Form.FolderBrowserDialog1.SelectedPath = Folder
+                              Box.DialogResult = DialogResult.OK
+                          End Sub)
+            Click(Button)
+        End Using
+    End Sub
 
     ''' <summary>Raises a control's Click event as a mouse click does.</summary>
     Friend Sub Click(Control As Control)

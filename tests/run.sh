@@ -5,6 +5,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build mpr2svg.Tests.vbproj -nologo -v quiet
+packages=$(dotnet msbuild mpr2svg.Tests.vbproj -nologo -getProperty:NuGetPackageRoot)
 export LANG=de_DE.UTF-8 MONO_IOMAP=all
-xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
+xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
     bin/Debug/net48/mpr2svg.Tests.dll -parallel none

@@ -68,6 +68,14 @@ Friend Module Ui
         End Using
     End Sub
 
+    ''' <summary>Clicks the start button and returns the texts of the boxes it opened.</summary>
+    Friend Function Start(Form As Global.mpr2svg.Form1) As List(Of String)
+        Using Boxes As New Dialogs()
+            Click(Form.Bu_Start)
+            Return Boxes.Texts
+        End Using
+    End Function
+
     ''' <summary>Raises a control's Click event as a mouse click does.</summary>
     Friend Sub Click(Control As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Control, {EventArgs.Empty})

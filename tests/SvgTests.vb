@@ -10,10 +10,7 @@ Public Class SvgTests
         ChooseFolder(Form, Form.Bu_Ordner_waehlen, Folder)
         Click(Form.Bu_SelectAll)
         Form.ChBo_TaschenEckig.Checked = Eckig
-        Using Boxes As New Dialogs()
-            Click(Form.Bu_Start)
-            Assert.Equal({"Datei wurde erstellt..."}, Boxes.Texts)
-        End Using
+        Assert.Equal({"Datei wurde erstellt..."}, Start(Form))
         Return File.ReadAllText(Path.Combine(Folder, "a.svg"))
     End Function
 

@@ -2,13 +2,6 @@ Public Class WorkflowTests
 
     Private Const Mpr As String = "[H" & vbCrLf & "_BSX=600" & vbCrLf & "_BSY=400" & vbCrLf & "!" & vbCrLf
 
-    Private Shared Function Start(Form As Global.mpr2svg.Form1) As List(Of String)
-        Using Boxes As New Dialogs()
-            Click(Form.Bu_Start)
-            Return Boxes.Texts
-        End Using
-    End Function
-
     <Fact>
     Public Sub FileList_ListsTheMprFileNames()
         Dim Folder = NewFolder("a.mpr", Mpr, "b.mpr", Mpr, "c.txt", "")

@@ -51,8 +51,9 @@ Module SVG_Export
         Exit Sub
 
 ' Errors from called writers that have no handler of their own end up here, and the remaining
-' steps are skipped.
+' steps are skipped. The file is closed with what was written so far, so it is not left locked.
 Fehler:
+        If Datei IsNot Nothing Then Datei.Close()
         MsgBox(Err.Description, MsgBoxStyle.Critical, "Fehler " & Err.Number)
 
     End Sub

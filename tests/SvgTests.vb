@@ -23,6 +23,16 @@ Public Class SvgTests
 
         Dim FromMacro = Svg("[H|_BSX=600|[001|L=""800""|B=""500.25""")
         Assert.Contains("width=""800mm"" height=""500.25mm""", FromMacro)
+
+        ' Without a size the error is reported and the SVG closed, so the file converts once fixed.
+        Dim Folder = NewFolder("a.mpr", "[H" & vbCrLf & "!" & vbCrLf)
+        Dim Form = NewForm1()
+        ChooseFolder(Form, Form.Bu_Ordner_waehlen, Folder)
+        Click(Form.Bu_SelectAll)
+        Start(Form)
+        File.WriteAllText(Path.Combine(Folder, "a.mpr"), Panel.Replace("|", vbCrLf) & "!" & vbCrLf)
+        Assert.Equal({"Datei wurde erstellt..."}, Start(Form))
+        Assert.Contains("width=""600mm"" height=""400mm""", File.ReadAllText(Path.Combine(Folder, "a.svg")))
     End Sub
 
     <Fact>

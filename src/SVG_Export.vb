@@ -229,8 +229,7 @@ Fehler:
                             ' the panel height. Example: MassY 600, Y=150 becomes 450. X is
                             ' written as read from the cell.
                             dec_y = MassY - dec_y
-                            Y = Replace(dec_y.ToString, ",", ".")
-                            pfadbefehl &= "M" & X & "," & Y
+                            pfadbefehl &= "M" & X & "," & Replace(dec_y.ToString, ",", ".")
                         End If
 
 
@@ -271,8 +270,7 @@ Fehler:
                                 dec_y = MassY - dec_y
                             End If
 
-                            Y = Replace(dec_y.ToString, ",", ".")
-                            pfadbefehl &= X & "," & Y
+                            pfadbefehl &= X & "," & Replace(dec_y.ToString, ",", ".")
 
                         End If
 
@@ -332,8 +330,7 @@ Fehler:
                                 dec_y = MassY - dec_y
                             End If
 
-                            Y = Replace(dec_y.ToString, ",", ".")
-                            pfadbefehl &= " " & X & "," & Y
+                            pfadbefehl &= " " & X & "," & Replace(dec_y.ToString, ",", ".")
 
                         End If
 

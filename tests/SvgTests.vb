@@ -39,9 +39,11 @@ Public Class SvgTests
     Public Sub Contours_OnePathPerBlockWithRelativeSegmentsAndArcFlags()
         Dim Text = Svg(Panel &
             "]1|$E0|KP |X=10|Y=20|$E1|KL |X=100|Y=20|$E2|KA |X=@10|Y=@10|R=10|DS=0|" &
-            "]2|$E0|KP |X=0|Y=0|$E1|KL |X=@5|Y=@0|$E2|KA |X=50|Y=50|R=25|DS=3|<100 \Kommentar\")
+            "]2|$E0|KP |X=0|Y=0|$E1|KL |X=@5|Y=@0|$E2|KA |X=50|Y=50|R=25|DS=3|" &
+            "]3|$E0|KP |X=10|Y=20|$E1|KL |X=100|<100 \Kommentar\")
         Assert.Contains("<path d=""M10,380 L100,380 a10,10 0 0 1 10,-10""/>", Text)
         Assert.Contains("<path d=""M0,400 l5,0 A25,25 0 1 0 50,350""/>", Text)
+        Assert.Contains("<path d=""M10,380 L100,380""/>", Text)
     End Sub
 
     <Fact>

@@ -816,13 +816,15 @@ Fehler:
                 Dim aft_y As String = Replace(splitwert_1(0), "(", "")
                 Dim vor_y As String = Replace(splitwert_1(1), "(", "")
                 vor_y = Replace(vor_y, "/", "")
-                Dim decvor_x As Double = CDbl(vor_x)
-                Dim decaft_x As Double = CDbl(aft_x)
-                Dim decaft_y As Double = CDbl(aft_y)
-                Dim decvor_y As Double = CDbl(vor_y)
-                Dim rotvor_y As Double = (90 * CInt(decvor_x > 0)) - CInt(decaft_x < 0)
+                Dim decvor_x As Double = CDbl(Replace(vor_x, ".", ","))
+                Dim decaft_x As Double = CDbl(Replace(aft_x, ".", ","))
+                Dim decaft_y As Double = CDbl(Replace(aft_y, ".", ","))
+                Dim decvor_y As Double = CDbl(Replace(vor_y, ".", ","))
+                ' 90*((x>0)-(x<0)) of the formula: CInt(True) is -1, hence the order of the terms.
+                Dim rotvor_y As Double = 90 * (CInt(decaft_x < 0) - CInt(decvor_x > 0))
                 Dim resultat_arctan As Double = 90 * CInt(decvor_x > 0) - CInt(decaft_x < 0)
                 resultat_arctan = rotvor_y - Math.Atan(decaft_y / decvor_y) * (180 / Math.PI)
+                Winkel = resultat_arctan
             End If
 
             '----- XR

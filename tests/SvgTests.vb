@@ -53,7 +53,8 @@ Public Class SvgTests
             "<102 \BohrVert\|XA=""100""|YA=""50""|DU=""5""|AN=""3""|AB=""32""|WI=""90""|" &
             "<102 \BohrVert\|XA=""300""|YA=""50""|DU=""5""|AN=""1""|LA=""64""|AB=""32""|WI=""0""|" &
             "<102 \BohrVert\|XA=""500""|YA=""200""|DU=""6""|AN=""3""|AB=""32""|WI=""0""|MI=""1""|" &
-            "<102 \BohrVert\|XA=""100""|YA=""300""|DU=""10""|AN=""2""|AB=""20""|WI=""0""|XR=""-1""|YR=""0""")
+            "<102 \BohrVert\|XA=""100""|YA=""300""|DU=""10""|AN=""2""|AB=""20""|WI=""0""|XR=""-1""|YR=""0""|" &
+            "<102 \BohrVert\|XA=""400""|YA=""100""|DU=""4""|AN=""2""|AB=""10""|WI=""90*(((1.5)>0)-((1.5)<0))-ARCTAN((2)/(1.5))""")
         Assert.Contains("<circle cx=""50"" cy=""300"" r=""4"" fill=""#7F7F7F""/>", Text)
         For Each Y In {"350", "318", "286"}
             Assert.Contains("<circle cx=""100"" cy=""" & Y & """ r=""2.5""", Text)
@@ -66,7 +67,9 @@ Public Class SvgTests
         Next
         Assert.Contains("<circle cx=""100"" cy=""100"" r=""5""", Text)
         Assert.Contains("<circle cx=""80"" cy=""100"" r=""5""", Text)
-        Assert.Equal(12, Text.Split({"<circle"}, StringSplitOptions.None).Length - 1)
+        Assert.Contains("<circle cx=""400"" cy=""300"" r=""2""", Text)
+        Assert.Contains("<circle cx=""408"" cy=""294"" r=""2""", Text)
+        Assert.Equal(14, Text.Split({"<circle"}, StringSplitOptions.None).Length - 1)
     End Sub
 
     <Fact>

@@ -135,7 +135,8 @@ Fehler:
             Dim Datenstrom As New StreamReader(Dateipfad, Encoding.ASCII)
             ' Each line starting with "[", "]", "<", "$" or "!" opens a section. The counter holds
             ' the lines since the previous such line, including this one. Example: a header, three
-            ' lines, then a header gives 4. The largest value sizes the grid columns.
+            ' lines, then a header gives 4. The largest value sizes the grid columns, and the lines
+            ' after the last section line are counted after the loop.
             Do Until Datenstrom.Peek = -1
                 Aktuelle_Spalte += 1
                 Zeile = Datenstrom.ReadLine
@@ -153,6 +154,7 @@ Fehler:
 
                 LiBo_MprDatei.Items.Add(Zeile)
             Loop
+            If Aktuelle_Spalte > Maximal_Spalten_Anzahl Then Maximal_Spalten_Anzahl = Aktuelle_Spalte
             Datenstrom.Close()
         End If
 
@@ -180,7 +182,8 @@ Fehler:
 
         Dim Zeile As String
         ' Starts at -1 so the first section line creates row 0. The file must begin with a section
-        ' line; otherwise row -1 is addressed and the error handler reports it.
+        ' line; otherwise row -1 is addressed, and the error goes to the caller, which reports it
+        ' and skips the SVG.
         Dim Zeilen_Nummer As Integer = -1
         Dim Aktuelle_Spalte As Integer
 
@@ -204,7 +207,7 @@ Fehler:
         Exit Sub
 
 Fehler:
-        MsgBox(Err.Description, MsgBoxStyle.Critical, "Fehler " & Err.Number)
+        Err.Raise(Err.Number, Err.Source, Err.Description)
     End Sub
 
     Private Sub Spalten_erzeugen(ByVal Spalten As Integer)

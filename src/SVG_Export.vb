@@ -13,13 +13,13 @@ Module SVG_Export
         On Error GoTo Fehler
 
         '----- Dateiname anpassen
-        Dateiname = Replace(Dateiname, ".mpr", ".svg")
+        Dateiname = Replace(Dateiname, ".mpr", ".svg", , , CompareMethod.Text)
 
         '----- Dateipfad erzeugen
         Dim Zieldatei As String = Dateiordner & Dateiname
         ' Dateiordner must end with a path separator, since it is joined directly to the name.
-        ' Only a lowercase '.mpr' was turned into '.svg'. The writer creates or overwrites the
-        ' file and writes UTF-8, matching the XML declaration.
+        ' '.mpr' in any case becomes '.svg', so the program itself is never overwritten. The writer
+        ' creates or overwrites the file and writes UTF-8, matching the XML declaration.
         Dim Datei As New System.IO.StreamWriter(Zieldatei)
 
         '----- Plattenmasse ermitteln

@@ -15,12 +15,6 @@ Fehler:
     Private Sub Bu_Ordner_waehlen_Click(sender As Object, e As EventArgs) Handles Bu_Ordner_waehlen.Click
         On Error GoTo Fehler
 
-        Dim strOriserveRohteileListe As String = ""
-        Dim strOriserveEinzelteileListe As String = ""
-        Dim strAktuellerEinzelteil As String = ""
-        Dim intAnzahlEinzelteile = 0
-
-
         With FolderBrowserDialog1
             .ShowNewFolderButton = False
             .Description = "Ordner wählen..."
@@ -59,7 +53,6 @@ Fehler:
                 Dim Inhalt As String = File.ReadAllText(foundFile, Encoding.Default)
                 Dim Pfad() As String = Split(foundFile, Path.DirectorySeparatorChar, , CompareMethod.Binary)
                 Dim Datei As String = Pfad(UBound(Pfad))
-                Dim Stamm As String = Replace(foundFile, Datei, "")
                 LiBoChe_DateiListe.Items.Add(Datei)
             Next
 
@@ -319,9 +312,9 @@ Fehler:
     Private Sub Pic_Handbuch_Click(sender As Object, e As EventArgs) Handles Pic_Handbuch.Click
         On Error GoTo Fehler
 
-        Dim om As String = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
+        Dim Anwendungsdaten As String = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
 
-        Dim Ablageort As String = om & "\mpr2svg"
+        Dim Ablageort As String = Anwendungsdaten & "\mpr2svg"
 
         If Not Directory.Exists(Ablageort) Then
             Directory.CreateDirectory(Ablageort)

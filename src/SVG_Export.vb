@@ -159,7 +159,6 @@ Fehler:
 
         Dim Dec_MassX As Double = Form1.TeBo_MassX.Text
         Dim Dec_MassY As Double = Form1.TeBo_MassY.Text
-        Dim Dec9_2 As String = "0.##"
 
         ' CInt rounds to the nearest integer, with halves going to even: 600.5 gives 600 and 601.5
         ' gives 602.
@@ -175,20 +174,18 @@ Fehler:
         objDatei.WriteLine("<g fill = ""none"" stroke-width=""1"" stroke=""#000000"">")
 
         Dim split_inhalt() As String
-        Dim dec3_3 As String = "0.###"
         Dim MPRzeile As String
         Dim ZellenInhalt As String
         ' These values are not reset per row or per contour. A point lacking X=, Y=, R= or DS=
         ' reuses the last value read.
         Dim X As String = ""
         Dim Y As String = ""
-        Dim konvexoderkonkav As String = ""
+        Dim Radius As String = ""
         Dim DS As String = ""
         Dim pfadbefehl As String = ""
-        Dim MassYstring As String = Replace(Form1.TeBo_MassY.Text, ".", ",")
         ' TeBo_MassY already holds a comma, and the conversion uses the current culture.
-        Dim MassY As Double = MassYstring
-        Dim ausfahren As Boolean
+        Dim MassY As Double = Replace(Form1.TeBo_MassY.Text, ".", ",")
+        Dim relativ As Boolean
 
         For TabZ As Integer = 0 To Form1.DGV_MprDatei.Rows.Count - 1
             MPRzeile = Form1.DGV_MprDatei.Rows(TabZ).Cells(1).Value
@@ -234,26 +231,26 @@ Fehler:
 
 
                         If Microsoft.VisualBasic.Left(Form1.DGV_MprDatei.Rows(SpaZ).Cells(2).Value, 2) = "KL" Then
-                            ausfahren = False
+                            relativ = False
                             For ZeiZ As Integer = 1 To Form1.DGV_MprDatei.Columns.Count - 1
                                 If Form1.DGV_MprDatei.Rows(SpaZ).Cells(ZeiZ).Value <> "" Then
                                     ZellenInhalt = Form1.DGV_MprDatei.Rows(SpaZ).Cells(ZeiZ).Value
                                     If Microsoft.VisualBasic.Left(ZellenInhalt, 2) = "X=" Then
                                         ' One '@' on either coordinate makes the whole segment
                                         ' relative, written with a lowercase command.
-                                        If InStr(ZellenInhalt, "@") <> 0 Then ausfahren = True
+                                        If InStr(ZellenInhalt, "@") <> 0 Then relativ = True
                                         split_inhalt = Split(ZellenInhalt, "=")
                                         X = Replace(split_inhalt(1), "@", "")
                                     End If
                                     If Microsoft.VisualBasic.Left(ZellenInhalt, 2) = "Y=" Then
-                                        If InStr(ZellenInhalt, "@") <> 0 Then ausfahren = True
+                                        If InStr(ZellenInhalt, "@") <> 0 Then relativ = True
                                         split_inhalt = Split(ZellenInhalt, "=")
                                         Y = Replace(split_inhalt(1), "@", "")
                                     End If
                                 End If
                             Next
 
-                            If ausfahren Then
+                            If relativ Then
                                 pfadbefehl &= " l"
                             Else
                                 pfadbefehl &= " L"
@@ -264,7 +261,7 @@ Fehler:
                             ' A relative Y is an offset, so it is only negated to point the same
                             ' way in the drawing. An absolute Y is mirrored at the panel height.
                             ' Example: MassY 600, Y=@20 gives -20; Y=20 gives 580.
-                            If ausfahren Then
+                            If relativ Then
                                 dec_y *= -1
                             Else
                                 dec_y = MassY - dec_y
@@ -276,23 +273,23 @@ Fehler:
 
 
                         If Microsoft.VisualBasic.Left(Form1.DGV_MprDatei.Rows(SpaZ).Cells(2).Value, 2) = "KA" Then
-                            ausfahren = False
+                            relativ = False
                             For ZeiZ As Integer = 1 To Form1.DGV_MprDatei.Columns.Count - 1
                                 If Form1.DGV_MprDatei.Rows(SpaZ).Cells(ZeiZ).Value <> "" Then
                                     ZellenInhalt = Form1.DGV_MprDatei.Rows(SpaZ).Cells(ZeiZ).Value
                                     If Microsoft.VisualBasic.Left(ZellenInhalt, 2) = "X=" Then
-                                        If InStr(ZellenInhalt, "@") <> 0 Then ausfahren = True
+                                        If InStr(ZellenInhalt, "@") <> 0 Then relativ = True
                                         split_inhalt = Split(ZellenInhalt, "=")
                                         X = Replace(split_inhalt(1), "@", "")
                                     End If
                                     If Microsoft.VisualBasic.Left(ZellenInhalt, 2) = "Y=" Then
-                                        If InStr(ZellenInhalt, "@") <> 0 Then ausfahren = True
+                                        If InStr(ZellenInhalt, "@") <> 0 Then relativ = True
                                         split_inhalt = Split(ZellenInhalt, "=")
                                         Y = Replace(split_inhalt(1), "@", "")
                                     End If
                                     If Microsoft.VisualBasic.Left(ZellenInhalt, 2) = "R=" Then
                                         split_inhalt = Split(ZellenInhalt, "=")
-                                        konvexoderkonkav = split_inhalt(1)
+                                        Radius = split_inhalt(1)
                                     End If
                                     If Microsoft.VisualBasic.Left(ZellenInhalt, 3) = "DS=" Then
                                         split_inhalt = Split(ZellenInhalt, "=")
@@ -301,13 +298,13 @@ Fehler:
                                 End If
                             Next
 
-                            If ausfahren Then
+                            If relativ Then
                                 pfadbefehl &= " a"
                             Else
                                 pfadbefehl &= " A"
                             End If
 
-                            pfadbefehl &= konvexoderkonkav & "," & konvexoderkonkav & " 0"
+                            pfadbefehl &= Radius & "," & Radius & " 0"
                             ' These are the SVG arc flags after the fixed x-axis-rotation of 0.
                             ' The large-arc flag is 1 for DS 2 or 3, and the sweep flag is 1 for
                             ' DS 0 or 2. The R value becomes both radii.
@@ -324,7 +321,7 @@ Fehler:
 
                             '----- Y-Wert umrechnen
                             Dim dec_y As Double = Replace(Y, ".", ",")
-                            If ausfahren Then
+                            If relativ Then
                                 dec_y *= -1
                             Else
                                 dec_y = MassY - dec_y

@@ -382,7 +382,7 @@ Fehler:
         '----------------------------------------------
         If ID = "<102" Then BohrenVertikal_2_Kreis(Row, objDatei)
         If ID = "<109" Then
-            Dim wrk As String = ""
+            Dim richtung As String = ""
             Dim split_inhalt() As String
             Dim ZellenInhalt As String
             Dim zellinhalt As String
@@ -405,7 +405,7 @@ Fehler:
             Dim XAzeile As String
             Dim YAzeile As String
             Dim rotate As String
-            Dim NBzeile As String
+            Dim Laengezeile As String
             Dim RK As String = ""
 
             For TabZ As Integer = 1 To Form1.DGV_MprDatei.Columns.Count - 1
@@ -463,19 +463,19 @@ Fehler:
             If NB <> "" Then
                 If xpze > xpz Then
                     breit = xpze - xpz
-                    wrk = "RE"
+                    richtung = "RE"
                 Else
                     breit = xpz - xpze
-                    wrk = "LI"
+                    richtung = "LI"
                 End If
 
                 Dim hypo, rotateDouble As Double
                 If ypze > ypz Then
                     hoch = ypze - ypz
-                    wrk &= "OB"
+                    richtung &= "OB"
                 Else
                     hoch = ypz - ypze
-                    wrk &= "UN"
+                    richtung &= "UN"
                 End If
                 ' Angle of the groove against the X axis, 0..90 degrees, corrected below for each
                 ' direction. The drawing's Y points down, so a groove rising to the right gets a
@@ -484,17 +484,17 @@ Fehler:
                 ' up gets 270.
                 rotateDouble = Math.Atan(hoch / breit) * (180 / Math.PI)
 
-                If wrk = "REOB" Then
+                If richtung = "REOB" Then
                     rotateDouble = rotateDouble * -1
                 End If
-                If wrk = "LIOB" Then
+                If richtung = "LIOB" Then
                     rotateDouble = rotateDouble + 180
                 End If
-                If wrk = "LIUN" Then
+                If richtung = "LIUN" Then
                     rotateDouble = rotateDouble * -1
                     rotateDouble = rotateDouble + 180
                 End If
-                If wrk = "REUN" Then
+                If richtung = "REUN" Then
                 End If
 
                 ' The groove length becomes the rectangle width. Example: 30 across and 40 up
@@ -509,18 +509,17 @@ Fehler:
                 If RK = "NoWRK" Then ypz_nr = ypz + NBwert / 2
                 If RK = "WRKR" Then ypz_nr = ypz
 
-                Dim massystring As String = Replace(Form1.TeBo_MassY.Text, ".", ",")
-                Dim massy As Double = massystring
+                Dim massy As Double = Replace(Form1.TeBo_MassY.Text, ".", ",")
                 ypz_nr = massy - ypz_nr
                 ypz = massy - ypz
 
                 XAzeile = Replace(xpz_nr.ToString, ",", ".")
                 YAzeile = Replace(ypz_nr.ToString, ",", ".")
                 YA = Replace(ypz.ToString, ",", ".")
-                NBzeile = Replace(hypo.ToString, ",", ".")
+                Laengezeile = Replace(hypo.ToString, ",", ".")
                 NB = Replace(NBwert.ToString, ",", ".")
                 rotate = Replace(rotateDouble.ToString, ",", ".")
-                Pfad = "<rect width=""" & NBzeile & """ height=""" & NB & """ x=""" & XAzeile & """ y=""" & YAzeile & """"
+                Pfad = "<rect width=""" & Laengezeile & """ height=""" & NB & """ x=""" & XAzeile & """ y=""" & YAzeile & """"
                 ' Rotation pivots on the start point, which lies on the rectangle's left edge, so
                 ' the bar turns together with its line.
                 Pfad &= " transform=""rotate(" & rotate & ", " & XAzeile & ", " & YA & ")"""
@@ -528,8 +527,7 @@ Fehler:
                 objDatei.WriteLine(Pfad)
             Else
 
-                Dim massystring As String = Replace(Form1.TeBo_MassY.Text, ".", ",")
-                Dim massy As Double = massystring
+                Dim massy As Double = Replace(Form1.TeBo_MassY.Text, ".", ",")
                 ypz = massy - ypz
                 ypze = massy - ypze
 
@@ -546,7 +544,6 @@ Fehler:
 
         ' Taschenmakro
         If ID = "<112" Then
-            Dim wrk As String = ""
             Dim split_inhalt() As String
             Dim ZellenInhalt As String
             Dim zellinhalt As String
@@ -562,14 +559,13 @@ Fehler:
             Dim xpze As Double
             Dim ypze As Double
             Dim Pfad As String
-            Dim Form As String = ""
-            Dim durchmesser As Double
-            Dim lange As Double
+            Dim radius As Double
+            Dim laenge As Double
             Dim breite As Double
             Dim winkel As Double
             Dim XAzeile As String
             Dim YAzeile As String
-            Dim iRand As Boolean = False
+            Dim istKreis As Boolean = False
 
             For spa_z As Integer = 1 To Form1.DGV_MprDatei.Columns.Count - 1
                 If Form1.DGV_MprDatei.Rows(Row).Cells(spa_z).Value <> "" Then
@@ -595,13 +591,13 @@ Fehler:
                             zellinhalt = Replace(zellinhalt, Chr(34), "")
                             zellinhalt = Replace(zellinhalt, ".", ",")
                             RD = zellinhalt
-                            durchmesser = CDbl(Replace(RD, ".", ","))
+                            radius = CDbl(Replace(RD, ".", ","))
                         End If
                         If ZellenText = "LA" Then
                             zellinhalt = Replace(zellinhalt, Chr(34), "")
                             zellinhalt = Replace(zellinhalt, ".", ",")
                             LA = zellinhalt
-                            lange = CDbl(Replace(LA, ".", ","))
+                            laenge = CDbl(Replace(LA, ".", ","))
 
                         End If
                         If ZellenText = "BR" Then
@@ -625,19 +621,18 @@ Fehler:
             ' RD acts as a radius here: a missing side is filled with 2*RD. If both sides equal
             ' 2*RD, or neither side is given, the pocket is drawn as a circle. Example: LA=40,
             ' RD=20 and no BR gives BR=40 and then a circle of r=20.
-            If lange > 0 And breite = 0 And durchmesser > 0 Then breite = durchmesser * 2
-            If lange = 0 And breite > 0 And durchmesser > 0 Then lange = durchmesser * 2
-            If lange = breite And lange = durchmesser * 2 Then iRand = True
-            If lange = 0 And breite = 0 And durchmesser > 0 Then iRand = True
+            If laenge > 0 And breite = 0 And radius > 0 Then breite = radius * 2
+            If laenge = 0 And breite > 0 And radius > 0 Then laenge = radius * 2
+            If laenge = breite And laenge = radius * 2 Then istKreis = True
+            If laenge = 0 And breite = 0 And radius > 0 Then istKreis = True
 
             ' rückrechnen
-            Dim massystring As String = Replace(Form1.TeBo_MassY.Text, ".", ",")
-            Dim massy As Double = massystring
+            Dim massy As Double = Replace(Form1.TeBo_MassY.Text, ".", ",")
             ypz = massy - ypz
 
             ' XA/YA is the pocket centre, and the rectangle corner lies half a side back. Example:
             ' MassY 600, XA=100, YA=100, LA=40, BR=20 gives x=80, y=490.
-            xpze = xpz - (lange / 2)
+            xpze = xpz - (laenge / 2)
             ypze = ypz - (breite / 2)
 
             ' Rückrechnung
@@ -646,16 +641,16 @@ Fehler:
             ' Mirroring Y reverses the turning direction, so the angle becomes 360 minus WI. WI=0
             ' becomes rotate(360), which draws the shape unturned.
             winkel = 360 - winkel
-            LA = Replace(lange.ToString, ",", ".")
+            LA = Replace(laenge.ToString, ",", ".")
             BR = Replace(breite.ToString, ",", ".")
             XA = Replace(xpz.ToString, ",", ".")
             YA = Replace(ypz.ToString, ",", ".")
             WI = Replace(winkel.ToString, ",", ".")
-            RD = Replace(durchmesser.ToString, ",", ".")
-            If Not iRand Then
+            RD = Replace(radius.ToString, ",", ".")
+            If Not istKreis Then
                 Pfad = "<rect width=""" & LA & """ height=""" & BR & """ x=""" & XAzeile & """ y=""" & YAzeile & """"
                 ' Rounded corners use RD unless the square-corner box on the form is ticked.
-                If durchmesser > 0 And Form1.ChBo_TaschenEckig.Checked = False Then Pfad &= " rx=""" & RD & """ ry=""" & RD & """"
+                If radius > 0 And Form1.ChBo_TaschenEckig.Checked = False Then Pfad &= " rx=""" & RD & """ ry=""" & RD & """"
 
                 If winkel > 0 Then Pfad &= " transform=""rotate(" & WI & ", " & XA & ", " & YA & ")"""
                 Pfad &= " fill=""#7F7F7F""/>"

@@ -690,25 +690,25 @@ Fehler:
         Dim XA As Double
         Dim YAtext As String = ""
         Dim YA As Double
-        Dim ArbeitstIefeZell As String = ""
-        Dim ArbeitstIefe As Double
+        Dim DUtext As String = ""
+        Dim Durchmesser As Double
         Dim AnzBohrtext As String = ""
         Dim AnzBohrgangDbl As Double
-        Dim AnzBohranzahl As String = ""
-        Dim Rotarderzeile As String = ""
+        Dim TItext As String = ""
+        Dim Radiustext As String = ""
         Dim XX As Double
         Dim AbstandLaenge As String = ""
         Dim AbstandLaengeDbl As Double
         Dim AbstandBreite As String = ""
         Dim AbstandBreiteDbl As Double
-        Dim BohrtiefeDbl As Double
+        Dim Radius As Double
         Dim Winkel As String = ""
         Dim Winkeldbl As Double
         Dim XR As String = ""
         Dim YR As String = ""
-        Dim DMtext As String = ""
-        Dim a_last As Boolean = False
-        Dim berechnung As Boolean = False
+        Dim MItext As String = ""
+        Dim labool As Boolean = False
+        Dim mittig As Boolean = False
         Dim xrbool As Boolean = False
         Dim ObenUntenText As String = ""
         Dim xabohr As String = ""
@@ -746,15 +746,15 @@ Fehler:
                 split_zellinhalt = Split(ZellInhalt, "=")
                 split_text = split_zellinhalt(1)
                 split_text = Replace(split_text, Chr(34), "")
-                AnzBohranzahl = split_text
+                TItext = split_text
             End If
             '----- Zubehör Werkzeuge
             If Microsoft.VisualBasic.Left(ZellInhalt, 3) = "DU=" Then
                 split_zellinhalt = Split(ZellInhalt, "=")
                 split_text = split_zellinhalt(1)
                 split_text = Replace(split_text, Chr(34), "")
-                ArbeitstIefeZell = split_text
-                ArbeitstIefe = CDbl(Replace(ArbeitstIefeZell, ".", ","))
+                DUtext = split_text
+                Durchmesser = CDbl(Replace(DUtext, ".", ","))
             End If
 
             '------ Reihen oder Kreis
@@ -773,7 +773,7 @@ Fehler:
                 split_text = Replace(split_text, Chr(34), "")
                 AbstandLaenge = split_text
                 AbstandLaengeDbl = CDbl(Replace(AbstandLaenge, ".", ","))
-                a_last = True
+                labool = True
             End If
 
             '----- Reihen-Abstand berechnen
@@ -814,8 +814,7 @@ Fehler:
                 Dim decvor_y As Double = CDbl(Replace(vor_y, ".", ","))
                 ' 90*((x>0)-(x<0)) of the formula: CInt(True) is -1, hence the order of the terms.
                 Dim rotvor_y As Double = 90 * (CInt(decaft_x < 0) - CInt(decvor_x > 0))
-                Dim resultat_arctan As Double = 90 * CInt(decvor_x > 0) - CInt(decaft_x < 0)
-                resultat_arctan = rotvor_y - Math.Atan(decaft_y / decvor_y) * (180 / Math.PI)
+                Dim resultat_arctan As Double = rotvor_y - Math.Atan(decaft_y / decvor_y) * (180 / Math.PI)
                 Winkel = resultat_arctan
             End If
 
@@ -840,48 +839,47 @@ Fehler:
                 split_zellinhalt = Split(ZellInhalt, "=")
                 split_text = split_zellinhalt(1)
                 split_text = Replace(split_text, Chr(34), "")
-                DMtext = split_text
-                If DMtext = "1" Then
-                    berechnung = True
+                MItext = split_text
+                If MItext = "1" Then
+                    mittig = True
                 End If
             End If
 
         Next
 
         If ObenUntenText = "LSL" Or ObenUntenText = "SSS" Then
-            ArbeitstIefeZell = "d+2"
+            DUtext = "d+2"
         End If
 
-        Dim massystring As String = Replace(Form1.TeBo_MassY.Text, ".", ",")
-        Dim massy As Double = massystring
+        Dim massy As Double = Replace(Form1.TeBo_MassY.Text, ".", ",")
         ' Y is mirrored before stepping. The sin part of the step already carries the flipped
         ' angle, so adding it moves in drawing coordinates.
         YA = massy - YA
         '----- X=ArcTan die Werte aufsplitten
         If xrbool Then
             Dim decXR As Double = Replace(XR, ".", ",")
-            Dim decOR As Double = Replace(YR, ".", ",")
+            Dim decYR As Double = Replace(YR, ".", ",")
             ' With the quadrant checks below, this gives the direction of (XR, YR) from the +X
             ' axis in 0..360 degrees. Example: XR=1, YR=-1 gives Atan -45 and then 270+45 = 315.
             ' YR=0 divides to an infinite Double, Atan returns ±90, and the result becomes 0 or
             ' 180 without an exception.
-            Dim sinwert As Double = Math.Atan(decXR / decOR) * (180 / Math.PI)
-            If decOR < 0 Then
-                If sinwert < 0 Then
-                    sinwert = 270 + (sinwert * -1)
+            Dim xrwinkel As Double = Math.Atan(decXR / decYR) * (180 / Math.PI)
+            If decYR < 0 Then
+                If xrwinkel < 0 Then
+                    xrwinkel = 270 + (xrwinkel * -1)
                 Else
-                    sinwert = 270 - sinwert
+                    xrwinkel = 270 - xrwinkel
                 End If
             Else
-                If sinwert < 0 Then
-                    sinwert = 90 + (sinwert * -1)
+                If xrwinkel < 0 Then
+                    xrwinkel = 90 + (xrwinkel * -1)
                 Else
-                    sinwert = 90 - sinwert
+                    xrwinkel = 90 - xrwinkel
                 End If
 
             End If
 
-            Winkeldbl = sinwert
+            Winkeldbl = xrwinkel
             ' The angle is counted with Y up. The drawing's Y points down, so 360 minus the angle
             ' turns it the other way. Example: XR=1, YR=1 gives 45, stored as 315.
             Winkeldbl = 360 - Winkeldbl
@@ -895,7 +893,7 @@ Fehler:
         ' A given LA overrides AN. The count is the number of |AB| spacings that fit into LA, plus
         ' one for the first hole. Example: LA=96, AB=32 gives 4 holes. LA=100 also gives 4,
         ' because Int truncates.
-        If a_last Then
+        If labool Then
             If AbstandBreiteDbl < 0 Then
                 AnzBohrgangDbl = Int(AbstandLaengeDbl / (AbstandBreiteDbl * -1)) + 1
             Else
@@ -914,14 +912,14 @@ Fehler:
             Form1.DGV_Tempzeile.Rows.Clear()
             Form1.DGV_Tempzeile.Rows.Add()
             ' DU is halved for the radius, so it is taken as a diameter. Example: DU=8 gives r=4.
-            BohrtiefeDbl = ArbeitstIefe / 2
-            Rotarderzeile = CStr(BohrtiefeDbl)
-            Rotarderzeile = Replace(Rotarderzeile, ",", ".")
-            xabohr = Replace((XA).ToString, ",", ".")
-            yabohr = Replace((YA).ToString, ",", ".")
+            Radius = Durchmesser / 2
+            Radiustext = CStr(Radius)
+            Radiustext = Replace(Radiustext, ",", ".")
+            xabohr = Replace(XA.ToString, ",", ".")
+            yabohr = Replace(YA.ToString, ",", ".")
 
             '----- SVG-Zeile aufbauen
-            Dim Pfad As String = "<circle cx=""" & xabohr & """ cy=""" & yabohr & """ r=""" & Rotarderzeile & """"
+            Dim Pfad As String = "<circle cx=""" & xabohr & """ cy=""" & yabohr & """ r=""" & Radiustext & """"
 
             Pfad &= " fill=""#7F7F7F""/>"
             objDatei.WriteLine(Pfad)
@@ -930,23 +928,21 @@ Fehler:
         Else
             ' Without MI=1 the first hole is at XA/YA and the row runs from there in the drill
             ' direction. A count of 0 draws nothing.
-            If Not berechnung Then
+            If Not mittig Then
                 XX = XA
-                YA = CDbl(Replace(YA, ".", ","))
-                Dim anzahl_BA As Integer = AnzBohrgangDbl
-                For zahl As Integer = 1 To anzahl_BA
+                For zahl As Integer = 1 To AnzBohrgangDbl
                     xabohr = CStr(XX)
                     xabohr = Replace(xabohr, ",", ".")
                     yabohr = CStr(YA)
                     yabohr = Replace(yabohr, ",", ".")
                     Form1.DGV_Tempzeile.Rows.Clear()
                     Form1.DGV_Tempzeile.Rows.Add()
-                    BohrtiefeDbl = ArbeitstIefe / 2
-                    Rotarderzeile = CStr(BohrtiefeDbl)
-                    Rotarderzeile = Replace(Rotarderzeile, ",", ".")
+                    Radius = Durchmesser / 2
+                    Radiustext = CStr(Radius)
+                    Radiustext = Replace(Radiustext, ",", ".")
 
                     '----- SVG-Zeile aufbauen
-                    Dim Pfad As String = "<circle cx=""" & xabohr & """ cy=""" & yabohr & """ r=""" & Rotarderzeile & """"
+                    Dim Pfad As String = "<circle cx=""" & xabohr & """ cy=""" & yabohr & """ r=""" & Radiustext & """"
 
                     Pfad &= " fill=""#7F7F7F""/>"
                     objDatei.WriteLine(Pfad)
@@ -973,12 +969,12 @@ Fehler:
                     yabohr = Replace(yabohr, ",", ".")
                     Form1.DGV_Tempzeile.Rows.Clear()
                     Form1.DGV_Tempzeile.Rows.Add()
-                    BohrtiefeDbl = ArbeitstIefe / 2
-                    Rotarderzeile = CStr(BohrtiefeDbl)
-                    Rotarderzeile = Replace(Rotarderzeile, ",", ".")
+                    Radius = Durchmesser / 2
+                    Radiustext = CStr(Radius)
+                    Radiustext = Replace(Radiustext, ",", ".")
 
                     '----- SVG-Zeile aufbauen
-                    Dim Pfad As String = "<circle cx=""" & xabohr & """ cy=""" & yabohr & """ r=""" & Rotarderzeile & """"
+                    Dim Pfad As String = "<circle cx=""" & xabohr & """ cy=""" & yabohr & """ r=""" & Radiustext & """"
 
                     Pfad &= " fill=""#7F7F7F""/>"
                     objDatei.WriteLine(Pfad)
